@@ -109,11 +109,12 @@ Public Class Form1
                         cmd.Parameters.AddWithValue("@desc", lbl(X).Text)
                         cmd.Parameters.AddWithValue("@valor", txt(X).Text)
                         cmd.ExecuteNonQuery()
+                        Call SaveSetting(nom, "keys", txt(X).Tag, txt(X).Text)
                     Next
                     conec.Close()
                 End Using
             End Using
-            ' This branch writes to the database only; the registry is left unchanged.
+            ' Each field is saved in the registry too, where Carga reads it back.
             Exit Sub
         End If
         Using conec As New NpgsqlConnection(driver())

@@ -1,0 +1,1 @@
+create table if not exists parametros (tipo text, nombre text, "desc" text, valor text);
