@@ -79,15 +79,12 @@ Public Class Form1
         a.Filter = "Ejecutables | *.exe"
         ' Label text picks the picker; the EXE match is case-sensitive, the others are not.
         If lbl(sender.tag).Text.Contains("EXE") Then
-            a.ShowDialog()
-            txt(sender.TAG).Text = a.FileName
+            If a.ShowDialog() = DialogResult.OK Then txt(sender.TAG).Text = a.FileName
         ElseIf lbl(sender.tag).Text.ToUpper.Contains("IMPRESORA") Then
-            b.ShowDialog()
-            txt(sender.TAG).Text = b.PrinterSettings.PrinterName
+            If b.ShowDialog() = DialogResult.OK Then txt(sender.TAG).Text = b.PrinterSettings.PrinterName
         ElseIf lbl(sender.tag).Text.ToUpper.Contains("UBICACION") Then
             Dim c As New FolderBrowserDialog
-            c.ShowDialog()
-            txt(sender.tag).Text = c.SelectedPath
+            If c.ShowDialog() = DialogResult.OK Then txt(sender.tag).Text = c.SelectedPath
         End If
 
     End Sub
@@ -118,14 +115,13 @@ Public Class Form1
             Exit Sub
         End If
         Using conec As New NpgsqlConnection(driver())
-            ' Matches on nombre alone, so every row with that nombre is updated, whatever its
-            ' tipo.
-            Using cmd As New NpgsqlCommand("update parametros set valor = @val where nombre = @nombre", conec)
+            Using cmd As New NpgsqlCommand("update parametros set valor = @val where nombre = @nombre and tipo = @tipo", conec)
                 conec.Open()
                 For X = 0 To txt.Count - 1
                     cmd.Parameters.Clear()
                     cmd.Parameters.AddWithValue("@val", txt(X).Text)
                     cmd.Parameters.AddWithValue("@nombre", txt(X).Tag)
+                    cmd.Parameters.AddWithValue("@tipo", tipo)
                     cmd.ExecuteNonQuery()
                     Call SaveSetting(nom, "keys", txt(X).Tag, txt(X).Text)
                 Next

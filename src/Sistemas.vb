@@ -20,6 +20,7 @@ Public Class Sistemas
     End Sub
 
     Private Sub ListBox1_DoubleClick(sender As System.Object, e As System.EventArgs) Handles ListBox1.DoubleClick
+        If ListBox1.SelectedItem Is Nothing Then Exit Sub
         Dim f As New Form1
         f.tipo = ListBox1.SelectedItem
         f.ShowDialog()

@@ -63,7 +63,7 @@ Public Class Jobs
             f.Dispose()
         Next
         Sql("delete from parametros where nombre like 'test%' or tipo = @p0", pc)
-        For Each k In {"test_a", "test_b", "test_exe", "test_imp"}
+        For Each k In {"test_a", "test_b", "test_c", "test_exe", "test_imp"}
             Try
                 DeleteSetting("prendario", "keys", k)
             Catch ex As ArgumentException
@@ -80,8 +80,11 @@ Public Class Jobs
         Assert.Contains("GENERAL", kinds)
         Assert.Contains(pc, kinds)
         Assert.DoesNotContain("MAQ", kinds)
+        Dim dobleClic As Action = Sub() GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.ListBox1, {EventArgs.Empty})
+        ' A double click with no kind chosen opens nothing.
+        Assert.Null(Modal(dobleClic))
         s.ListBox1.SelectedItem = "GENERAL"
-        Dim f As Form1 = Modal(Sub() GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.ListBox1, {EventArgs.Empty}))
+        Dim f As Form1 = Modal(dobleClic)
         Assert.Equal("GENERAL", f.tipo)
         Assert.Contains("A", Textos(Of Label)(f).Split(","c))
     End Sub
@@ -111,19 +114,24 @@ Public Class Jobs
     Public Sub J4_BUSCAR_opens_the_picker_that_the_label_names()
         Sql("insert into parametros values ('MAQ', 'test_a', '1 ruta del EXE', ''), ('MAQ', 'test_b', '2 IMPRESORA', ''), " &
             "('MAQ', 'test_c', '3 Ubicacion', ''), ('MAQ', 'test_d', '4 ruta del exe', '')")
+        For Each k In {"test_a", "test_b", "test_c"}
+            SaveSetting("prendario", "keys", k, "antes")
+        Next
         Dim f = Abre(pc)
         Dim pickers = f.Panel1.Controls.OfType(Of Button).Take(4).Select(Function(b) Modal(AddressOf b.PerformClick)).ToList
         Assert.Equal({"Open", "Print", "Browse For Folder"}, pickers.Take(3).Select(Function(p) p.Text))
         Assert.Null(pickers(3))
+        ' Each picker was closed without a choice, so its field keeps its value.
+        Assert.Equal({"antes", "antes", "antes"}, f.Panel1.Controls.OfType(Of TextBox).Take(3).Select(Function(t) t.Text))
     End Sub
 
     <Fact>
     Public Sub J5_GUARDAR_for_a_kind_saves_valor_and_the_registry()
-        Sql("insert into parametros values ('TEST', 'test_a', 'Alfa', 'viejo')")
+        Sql("insert into parametros values ('TEST', 'test_a', 'Alfa', 'viejo'), ('MAQ', 'test_a', 'Alfa', 'otro')")
         Dim f = Abre("TEST")
         f.Panel1.Controls.OfType(Of TextBox).Single.Text = "nuevo"
         Guarda(f)
-        Assert.Equal("nuevo", Sql("select valor from parametros where nombre = 'test_a'"))
+        Assert.Equal("MAQ|otro;TEST|nuevo", Sql("select tipo, valor from parametros where nombre = 'test_a' order by tipo"))
         Assert.Equal("nuevo", Textos(Of TextBox)(Abre("TEST")))
     End Sub
 
