@@ -74,17 +74,17 @@ Public Class Form1
         Next
     End Sub
     Private Sub ACT_BTN(sender As Object, e As EventArgs)
-        Dim a As New OpenFileDialog
-        Dim b As New PrintDialog
-        a.Filter = "Ejecutables | *.exe"
+        Dim archivo As New OpenFileDialog
+        Dim impresora As New PrintDialog
+        archivo.Filter = "Ejecutables | *.exe"
         ' Label text picks the picker; the EXE match is case-sensitive, the others are not.
         If lbl(sender.tag).Text.Contains("EXE") Then
-            If a.ShowDialog() = DialogResult.OK Then txt(sender.TAG).Text = a.FileName
+            If archivo.ShowDialog() = DialogResult.OK Then txt(sender.TAG).Text = archivo.FileName
         ElseIf lbl(sender.tag).Text.ToUpper.Contains("IMPRESORA") Then
-            If b.ShowDialog() = DialogResult.OK Then txt(sender.TAG).Text = b.PrinterSettings.PrinterName
+            If impresora.ShowDialog() = DialogResult.OK Then txt(sender.TAG).Text = impresora.PrinterSettings.PrinterName
         ElseIf lbl(sender.tag).Text.ToUpper.Contains("UBICACION") Then
-            Dim c As New FolderBrowserDialog
-            If c.ShowDialog() = DialogResult.OK Then txt(sender.tag).Text = c.SelectedPath
+            Dim carpeta As New FolderBrowserDialog
+            If carpeta.ShowDialog() = DialogResult.OK Then txt(sender.tag).Text = carpeta.SelectedPath
         End If
 
     End Sub
