@@ -78,13 +78,13 @@ Public Class Form1
         Dim impresora As New PrintDialog
         archivo.Filter = "Ejecutables | *.exe"
         ' Label text picks the picker; the EXE match is case-sensitive, the others are not.
-        If lbl(sender.tag).Text.Contains("EXE") Then
-            If archivo.ShowDialog() = DialogResult.OK Then txt(sender.TAG).Text = archivo.FileName
-        ElseIf lbl(sender.tag).Text.ToUpper.Contains("IMPRESORA") Then
-            If impresora.ShowDialog() = DialogResult.OK Then txt(sender.TAG).Text = impresora.PrinterSettings.PrinterName
-        ElseIf lbl(sender.tag).Text.ToUpper.Contains("UBICACION") Then
+        If lbl(sender.Tag).Text.Contains("EXE") Then
+            If archivo.ShowDialog() = DialogResult.OK Then txt(sender.Tag).Text = archivo.FileName
+        ElseIf lbl(sender.Tag).Text.ToUpper.Contains("IMPRESORA") Then
+            If impresora.ShowDialog() = DialogResult.OK Then txt(sender.Tag).Text = impresora.PrinterSettings.PrinterName
+        ElseIf lbl(sender.Tag).Text.ToUpper.Contains("UBICACION") Then
             Dim carpeta As New FolderBrowserDialog
-            If carpeta.ShowDialog() = DialogResult.OK Then txt(sender.tag).Text = carpeta.SelectedPath
+            If carpeta.ShowDialog() = DialogResult.OK Then txt(sender.Tag).Text = carpeta.SelectedPath
         End If
 
     End Sub
@@ -102,7 +102,7 @@ Public Class Form1
                         cmd.Parameters.Clear()
                         cmd.CommandText = "insert into parametros (tipo,nombre,""desc"",valor) values (@tipo,@nombre,@desc,@valor)"
                         cmd.Parameters.AddWithValue("@tipo", My.Computer.Name.ToUpper)
-                        cmd.Parameters.AddWithValue("@nombre", txt(X).Tag())
+                        cmd.Parameters.AddWithValue("@nombre", txt(X).Tag)
                         cmd.Parameters.AddWithValue("@desc", lbl(X).Text)
                         cmd.Parameters.AddWithValue("@valor", txt(X).Text)
                         cmd.ExecuteNonQuery()
